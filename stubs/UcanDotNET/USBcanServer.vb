@@ -1,7 +1,7 @@
 ' Stand-in for the USB-CANmodul's .NET library (UcanDotNET) and the module behind it, which can't
 ' be had here: there is no driver DLL and no hardware. The plugged-in modules are the lines of a
-' text file (see ReadModules), and the initialised channels of one module share a simulated CAN
-' bus, as if they were cabled together. Error codes and status bits are the stand-in's own.
+' text file (see ReadModules), and the initialised channels of the modules a process uses share
+' a simulated CAN bus, as if they were cabled together. Error codes and status bits are the stand-in's own.
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.Threading
@@ -405,42 +405,69 @@ Public Class USBcanServer
     End Function
 
     ''' <summary>
-    ''' Puts a frame on the module's bus: every other initialised channel receives it, and in Tx
-    ''' echo mode the sender gets it back. With no other channel nobody acknowledges it: it is
-    ''' lost and the sender's CAN status gets an error bit.
+    ''' Puts a frame on the bus: every other initialised channel of the modules this process uses
+    ''' receives it, and in Tx echo mode the sender gets it back. With no other channel nobody
+    ''' acknowledges it: it is lost and the sender's CAN status gets an error bit.
     ''' </summary>
     Private Sub SendOnBus(ByVal bChannel_p As Byte, ByVal canMsg_p As tCanMsgStruct)
-        Dim receivers As New List(Of Byte)
+        Dim fAcked As Boolean = False
         Dim fStatusChanged As Boolean = False
+        Dim fEchoed As Boolean = False
         Dim bDeviceNr As Byte
+        Dim dwTime As Integer = Environment.TickCount And Int32.MaxValue
+        Dim modules As List(Of USBcanServer)
         SyncLock m_Lock
             If CheckChannel(bChannel_p) <> USBCAN_NO_ERROR Then Return
             bDeviceNr = m_Device.m_HwInfo.m_bDeviceNr
-            Dim dwTime As Integer = Environment.TickCount And Int32.MaxValue
+        End SyncLock
+        SyncLock s_UsedDevices
+            modules = New List(Of USBcanServer)(s_UsedDevices.Values)
+        End SyncLock
+        ' Each module takes the frame under its own lock only, so two senders never wait on each other.
+        For Each usbcan As USBcanServer In modules
+            fAcked = usbcan.ReceiveFromBus(canMsg_p, dwTime, If(usbcan Is Me, bChannel_p, ANY_CHANNEL)) Or fAcked
+        Next
+        SyncLock m_Lock
+            If CheckChannel(bChannel_p) <> USBCAN_NO_ERROR Then Return
             Dim sender As Channel = m_aChannel(bChannel_p)
-            For bCh As Byte = 0 To 1
-                If bCh <> bChannel_p AndAlso CheckChannel(bCh) = USBCAN_NO_ERROR Then
-                    m_aChannel(bCh).m_RxQueue.Enqueue(CopyMsg(canMsg_p, canMsg_p.m_bFF And FF_KEPT, dwTime))
-                    m_aChannel(bCh).m_dwRecvdCount += 1
-                    receivers.Add(bCh)
-                End If
-            Next
-            If receivers.Count = 0 Then
+            If Not fAcked Then
                 fStatusChanged = (sender.m_Info.m_wCanStatus And STATUS_NO_ACK) = 0
                 sender.m_Info.m_wCanStatus = sender.m_Info.m_wCanStatus Or STATUS_NO_ACK
             Else
                 sender.m_dwSentCount += 1
                 If sender.m_fTxEcho Then
                     sender.m_RxQueue.Enqueue(CopyMsg(canMsg_p, (canMsg_p.m_bFF And FF_KEPT) Or FF_TXECHO, dwTime))
-                    receivers.Add(bChannel_p)
+                    fEchoed = True
                 End If
             End If
         End SyncLock
         If fStatusChanged Then RaiseEvent StatusEvent(bDeviceNr, bChannel_p)
+        If fEchoed Then RaiseEvent CanMsgReceivedEvent(bDeviceNr, bChannel_p)
+    End Sub
+
+    ''' <summary>
+    ''' Queues a frame from the bus on each initialised channel but the sending one; True when one
+    ''' took it.
+    ''' </summary>
+    Private Function ReceiveFromBus(ByVal canMsg_p As tCanMsgStruct, ByVal dwTime_p As Integer, ByVal bSender_p As Byte) As Boolean
+        Dim receivers As New List(Of Byte)
+        Dim bDeviceNr As Byte
+        SyncLock m_Lock
+            If CheckModule() <> USBCAN_NO_ERROR Then Return False
+            bDeviceNr = m_Device.m_HwInfo.m_bDeviceNr
+            For bCh As Byte = 0 To 1
+                If bCh <> bSender_p AndAlso CheckChannel(bCh) = USBCAN_NO_ERROR Then
+                    m_aChannel(bCh).m_RxQueue.Enqueue(CopyMsg(canMsg_p, canMsg_p.m_bFF And FF_KEPT, dwTime_p))
+                    m_aChannel(bCh).m_dwRecvdCount += 1
+                    receivers.Add(bCh)
+                End If
+            Next
+        End SyncLock
         For Each bCh As Byte In receivers
             RaiseEvent CanMsgReceivedEvent(bDeviceNr, bCh)
         Next
-    End Sub
+        Return receivers.Count > 0
+    End Function
 
     ' A copy with its own data bytes: the caller may reuse its array.
     Private Shared Function CopyMsg(ByVal canMsg_p As tCanMsgStruct, ByVal bFF_p As Byte, ByVal dwTime_p As Integer) As tCanMsgStruct
