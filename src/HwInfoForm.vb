@@ -58,7 +58,7 @@ Public Class HwInfoForm
             ' BTR0 and BTR1 are joined as two hex bytes, so 0x00 and 0x14 give "(0x0014)".
             lbBTR0Ch0.Text = GetBaudrateMessage(pCanChInfo0.m_bBTR0, pCanChInfo0.m_bBTR1) & _
                 " (0x" & pCanChInfo0.m_bBTR0.ToString("X2") & pCanChInfo0.m_bBTR1.ToString("X2") & ")"
-            lbBaudExCh0.Text = GetBaudrateExMessage(CType(pCanChInfo0.m_dwBaudrate, Int16)) & _
+            lbBaudExCh0.Text = GetBaudrateExMessage(pCanChInfo0.m_dwBaudrate) & _
                 " (0x" & pCanChInfo0.m_dwBaudrate.ToString("X8") & ")"
             lbOCRCh0.Text = "0x" & pCanChInfo0.m_bOCR.ToString("X2")
             lbAMRCh0.Text = "0x" & pCanChInfo0.m_dwAMR.ToString("X8")
@@ -84,7 +84,7 @@ Public Class HwInfoForm
                 " (0x" & pCanChInfo1.m_wCanStatus.ToString("X4") & ")"
             lbBTR0Ch1.Text = GetBaudrateMessage(pCanChInfo1.m_bBTR0, pCanChInfo1.m_bBTR1) & _
                 " (0x" & pCanChInfo1.m_bBTR0.ToString("X2") & pCanChInfo1.m_bBTR1.ToString("X2") & ")"
-            lbBaudExCh1.Text = GetBaudrateExMessage(CType(pCanChInfo1.m_dwBaudrate, Int16)) & _
+            lbBaudExCh1.Text = GetBaudrateExMessage(pCanChInfo1.m_dwBaudrate) & _
                 " (0x" & pCanChInfo1.m_dwBaudrate.ToString("X8") & ")"
             lbOCRCh1.Text = "0x" & pCanChInfo1.m_bOCR.ToString("X2")
             lbAMRCh1.Text = "0x" & pCanChInfo1.m_dwAMR.ToString("X8")

@@ -177,6 +177,16 @@ Public Class MainFormTests
         Assert.Equal("0x1A", dlg.lbOCRCh0.Text)
         Assert.Equal("0xFFFFFFFF", dlg.lbAMRCh0.Text)
         Assert.Equal("Not Initialized", dlg.lbModeCh1.Text)
+        ' Extended baud rate codes above 16 bits, on both channels of the other module.
+        Using usbcan As New USBcanServer, dlgEx As New HwInfoForm
+            usbcan.InitHardware(0)
+            usbcan.InitCan(0, USBcanServer.eUcanBaudrate.USBCAN_BAUD_1MBit, &H10000, &HFFFFFFFF, 0, 0, &H1A)
+            usbcan.InitCan(1, USBcanServer.eUcanBaudrate.USBCAN_BAUD_1MBit, &H20000, &HFFFFFFFF, 0, 0, &H1A)
+            dlgEx.SetUSBcan(usbcan)
+            dlgEx.Show()
+            Assert.Equal("65536 (0x00010000)", dlgEx.lbBaudExCh0.Text)
+            Assert.Equal("131072 (0x00020000)", dlgEx.lbBaudExCh1.Text)
+        End Using
     End Sub
 
     <Fact>
