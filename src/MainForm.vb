@@ -225,6 +225,7 @@ Partial Public Class MainForm
     Private Sub MyEnumDelegateCallback(ByVal dwIndex_p As Integer, ByVal fIsUsed_p As Boolean, ByVal pHwInfoEx_p As USBcanServer.tUcanHardwareInfoEx, ByRef fDoInitialize_p As Boolean, ByRef fTryNext_p As Boolean)
         ' Always register a new instance for the USB-CAN-Modul.
         fDoInitialize_p = True
+        m_DeviceNrInst1 = pHwInfoEx_p.m_bDeviceNr
 
         ' Stop enumeration after this USB-CANmodul
         fTryNext_p = False
@@ -469,8 +470,8 @@ Partial Public Class MainForm
 #Region " USB-CANmodul Event Handler Methods"
 
     Private Sub USBcan_CanMsgReceived(ByVal bDeviceNr_p As Byte, ByVal bChannel_p As Byte) Handles m_USBcanInst1.CanMsgReceivedEvent
-        ' Events from other device numbers are ignored. m_DeviceNrInst1 is &HFF until
-        ' GetHardwareInfo succeeds.
+        ' Events from other device numbers are ignored. m_DeviceNrInst1 is &HFF until a connect
+        ' has read the module's device number.
         If (m_DeviceNrInst1 = bDeviceNr_p) Then
             ' Inform receive thread.
             CType(m_RxWaitHandles(1), AutoResetEvent).[Set]()

@@ -115,6 +115,13 @@ Public Class MainFormTests
         Assert.Equal("00", form.StatusBarPanelCode.Text)
         Assert.False(form.MenuItemConnect.Enabled)
         Assert.True(form.MenuItemShutdown.Enabled)
+        ' A frame that the other module puts on the bus is received and listed.
+        Using usbcan As New USBcanServer
+            usbcan.InitHardware(0)
+            usbcan.InitCan(0, USBcanServer.eUcanBaudrate.USBCAN_BAUD_1MBit, 0, &HFFFFFFFF, 0, 0, &H1A)
+            usbcan.WriteCanMsg(0, {USBcanServer.tCanMsgStruct.CreateInstance(&H123, 0)}, 0)
+            Assert.True(WaitFor(Function() Rows(form).Any(Function(row) row.StartsWith("0|0x123|8|00 00 00 00 00 00 00 00 |Rx "))))
+        End Using
     End Sub
 
     <Fact>
