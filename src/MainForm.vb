@@ -437,11 +437,12 @@ Partial Public Class MainForm
 
         'Update StatusBar
         StatusBarPanelText.Text = "USB-CANmodul is being shut down"
+        Dim fWasInitialized As Boolean = m_fIsInst1Initialized
 
         ' Delete all allocated or initialized resources.
         DeleteAllResources()
 
-        If m_fIsInst1Initialized Then
+        If fWasInitialized Then
             ' Activate Menu Item.
             MenuItemTxEchoMode.Enabled = True
 
