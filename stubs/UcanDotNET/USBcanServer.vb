@@ -1,7 +1,8 @@
 ' Stand-in for the USB-CANmodul's .NET library (UcanDotNET) and the module behind it, which can't
 ' be had here: there is no driver DLL and no hardware. The plugged-in modules are the lines of a
 ' text file (see ReadModules), and the initialised channels of the modules a process uses share
-' a simulated CAN bus, as if they were cabled together. Error codes and status bits are the stand-in's own.
+' a simulated CAN bus, as if they were cabled together. Error codes and status bits are the
+' stand-in's own.
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.Threading
