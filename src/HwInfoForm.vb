@@ -28,7 +28,7 @@ Public Class HwInfoForm
         ' *** Hardware-Informationen abfragen ***
         Err = m_USBcan.GetHardwareInfo(HwInfoEx, pCanChInfo0, pCanChInfo1)
 
-        lbHandle.Text = CType(HwInfoEx.m_UcanHandle, Int32).ToString()
+        lbHandle.Text = HwInfoEx.m_UcanHandle.ToString()
         lbDeviceNr.Text = HwInfoEx.m_bDeviceNr.ToString()
         lbSerialNr.Text = HwInfoEx.m_dwSerialNr.ToString()
         ' Uses the same byte layout as the UserDLL version above.

@@ -17,7 +17,7 @@ Partial Public Class MainForm
 
     ' Prepare first element in CAN message structure to send
 
-    m_canMsgStruct(0) = USBcanServer.tCanMsgStruct.CreateInstance(&H441, CType(0, Byte))
+    m_canMsgStruct(0) = USBcanServer.tCanMsgStruct.CreateInstance(&H441, 0)
     ' DLC 8 sends all 8 data bytes. Each send only overwrites bytes 0 to 3 with the counter.
     m_canMsgStruct(0).m_bDLC = 8
 
@@ -95,7 +95,7 @@ Partial Public Class MainForm
 #Region " Menu Click Events "
 
   Private Sub MenuItemConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemConnect.Click
-    Dim bRetVal As Byte = CType(0, Byte)
+    Dim bRetVal As Byte = 0
 
     ' Is the USB-CANmodul already connected?
     If (Me.m_fIsInst1Initialized = False) Then
@@ -116,11 +116,11 @@ Partial Public Class MainForm
       m_USBcanInst1 = New USBcanServer
 
       ' Try to initialize USB-CANmodul (has no effect if already initialized).
-      bRetVal = CType(m_USBcanInst1.InitHardware(CType(255, Byte)), Byte)
+      bRetVal = m_USBcanInst1.InitHardware(255)
 
       If (bRetVal = USBcanServer.USBCAN_NO_ERROR) Then
                 ' Initialize the can-interface with wanted baudrate
-                bRetVal = CType(m_USBcanInst1.InitCan(0, CType(USBcanServer.eUcanBaudrate.USBCAN_BAUD_1MBit, Short), 0, &HFFFFFFFF, 0, CType(eUcanMode, Byte), CType(&H1A, Byte)), Byte)
+                bRetVal = m_USBcanInst1.InitCan(0, USBcanServer.eUcanBaudrate.USBCAN_BAUD_1MBit, 0, &HFFFFFFFF, 0, eUcanMode, &H1A)
                 If (bRetVal = USBcanServer.USBCAN_NO_ERROR) Then
 
                     Dim tHwInfo As USBcanServer.tUcanHardwareInfoEx
@@ -128,7 +128,7 @@ Partial Public Class MainForm
                     Dim tChInfo1 As USBcanServer.tUcanChannelInfo
                     bRetVal = m_USBcanInst1.GetHardwareInfo(tHwInfo, tChInfo0, tChInfo1)
                     If (bRetVal = USBcanServer.USBCAN_NO_ERROR) Then
-                        m_DeviceNrInst1 = CType(tHwInfo.m_bDeviceNr, Byte)
+                        m_DeviceNrInst1 = tHwInfo.m_bDeviceNr
                     End If
 
                     If bRetVal = USBcanServer.USBCAN_NO_ERROR Then
@@ -136,7 +136,7 @@ Partial Public Class MainForm
                             Dim aCyclicDefineMsg(1) As USBcanServer.tCanMsgStruct
                             Dim aCyclicDefineMsgRead(1) As USBcanServer.tCanMsgStruct
                             ' Define first message, USBCAN_CANMSG_FF_STD = standard message with 11-Bit identifier
-                            aCyclicDefineMsg(0) = USBcanServer.tCanMsgStruct.CreateInstance(&H61F,  0)
+                            aCyclicDefineMsg(0) = USBcanServer.tCanMsgStruct.CreateInstance(&H61F, 0)
                             aCyclicDefineMsg(0).m_bData(0) = &H40 ' First parameter
                             aCyclicDefineMsg(0).m_bData(1) = 0   ' second parameter low byte
                             aCyclicDefineMsg(0).m_bData(2) = &H10   ' second parameter high byte
@@ -144,20 +144,20 @@ Partial Public Class MainForm
                             aCyclicDefineMsg(0).m_dwTime = 1000 ' 1 second
 
                             ' Define second message as remote request
-                            aCyclicDefineMsg(1) = USBcanServer.tCanMsgStruct.CreateInstance(&H71F,  &H40)
+                            aCyclicDefineMsg(1) = USBcanServer.tCanMsgStruct.CreateInstance(&H71F, &H40)
                             aCyclicDefineMsg(1).m_bDLC = 1 ' data length = 1
                             aCyclicDefineMsg(1).m_dwTime = 1200 ' 1.2 seconds
-                            bRetVal = m_USBcanInst1.DefineCyclicCanMsg(CType(0, Byte), aCyclicDefineMsg)
+                            bRetVal = m_USBcanInst1.DefineCyclicCanMsg(0, aCyclicDefineMsg)
 
 
                             bRetVal = m_USBcanInst1.ReadCyclicCanMsg(0, aCyclicDefineMsgRead, 0)
 
-                            bRetVal = m_USBcanInst1.EnableCyclicCanMsg(CType(0, Byte), Int32.MinValue)
+                            bRetVal = m_USBcanInst1.EnableCyclicCanMsg(0, Int32.MinValue)
                         End If
                     End If
 
                     ' re-initialize next CAN-channel (if available) of first opened interface
-          bRetVal = CType(m_USBcanInst1.InitCan(1, CType(USBcanServer.eUcanBaudrate.USBCAN_BAUD_1MBit, Short), 0, &HFFFFFFFF, 0, CType(eUcanMode, Byte), CType(&H1A, Byte)), Byte)
+          bRetVal = m_USBcanInst1.InitCan(1, USBcanServer.eUcanBaudrate.USBCAN_BAUD_1MBit, 0, &HFFFFFFFF, 0, eUcanMode, &H1A)
           ' Failure on channel 1 does not undo the connection; channel 0 alone is enough. This
           ' result is the code shown in the status bar.
           If (bRetVal = USBcanServer.USBCAN_NO_ERROR) Then
@@ -233,7 +233,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub MenuItemConnectBasicG4_Click(sender As Object, e As EventArgs) Handles MenuItemConnectBasicG4.Click
-        Dim bRetVal As Byte = CType(0, Byte)
+        Dim bRetVal As Byte = 0
         Dim canInst As USBcanServer()
 
         If (Me.m_fIsInst1Initialized = False) Then
@@ -258,8 +258,8 @@ Partial Public Class MainForm
 
                 'try to init first and only channel
                 m_USBcanInst1 = canInst(0)
-                ' Byte.MinValue is channel 0, the only channel used on this path.
-                bRetVal = CType(m_USBcanInst1.InitCan(Byte.MinValue, eUcanBaudrate, 0, &HFFFFFFFF, 0, CType(eUcanMode, Byte), CType(&H1A, Byte)), Byte)
+                ' Channel 0 is the only channel used on this path.
+                bRetVal = m_USBcanInst1.InitCan(0, eUcanBaudrate, 0, &HFFFFFFFF, 0, eUcanMode, &H1A)
                 If (bRetVal = USBcanServer.USBCAN_NO_ERROR) Then
                     ' Update StatusBar
                     StatusBarPanelText.Text = "Successfully connected to single-channel USB-CANmodul"
@@ -323,7 +323,7 @@ Partial Public Class MainForm
   Private Sub MenuItemSendMsg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSendMsg.Click
     ' Initialise message structure.
 
-    Dim bRetVal As Byte = CType(0, Byte)
+    Dim bRetVal As Byte = 0
 
     ' Check if CAN is initialized.
     If m_fIsInst1Initialized = True Then
@@ -338,7 +338,7 @@ Partial Public Class MainForm
             m_canMsgStruct(0).m_bData(3) = CType((m_dwMsgCount >> 0) And 255, Byte)
 
             ' Transmit CAN message.
-            bRetVal = CType(m_USBcanInst1.WriteCanMsg(CType(0, Byte), m_canMsgStruct, CType(0, Integer)), Byte)
+            bRetVal = m_USBcanInst1.WriteCanMsg(0, m_canMsgStruct, 0)
       If bRetVal = USBcanServer.USBCAN_NO_ERROR Then
         StatusBarPanelText.Text = "Sent CAN message"
         StatusBarPanelCode.Text = (bRetVal).ToString("X2")
@@ -346,10 +346,10 @@ Partial Public Class MainForm
                 System.Threading.Monitor.Enter(m_USBcanInst1)
                 Try
                     ' add CAN message to list view, only when TxEchoMode not activated
-                    If Not CBool(m_fTxEchoMode) Then
+                    If Not m_fTxEchoMode Then
                         ' In Tx echo mode the sent message comes back through the receive path and
                         ' is listed there. Adding it here as well would list it twice.
-                        addCanMessage(m_canMsgStruct(0), CType(0, Byte), False)
+                        addCanMessage(m_canMsgStruct(0), 0, False)
 
                         ' Make the last added item visible
                         CanMsgListView.EnsureVisible(CanMsgListView.Items.Count - 1)
@@ -371,14 +371,14 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub MenuItemResetCan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemResetCan.Click
-        Dim bRetVal As Byte = CType(0, Byte)
+        Dim bRetVal As Byte = 0
 
         ' Check if CAN is initialized.
         If m_fIsInst1Initialized = True Then
 
             ' Reset CAN.
             If Me.m_USBcanInst1.IsCan0Initialized Then
-                bRetVal = Me.m_USBcanInst1.ResetCan(CType(0, Byte), &HF003)
+                bRetVal = Me.m_USBcanInst1.ResetCan(0, &HF003)
                 If bRetVal = USBcanServer.USBCAN_NO_ERROR Then
                     'Update StatusBar
                     StatusBarPanelText.Text = "Successfully reset CAN channel 0"
@@ -395,7 +395,7 @@ Partial Public Class MainForm
                 End If
             End If
             If Me.m_USBcanInst1.IsCan1Initialized Then
-                bRetVal = Me.m_USBcanInst1.ResetCan(CType(1, Byte), 0)
+                bRetVal = Me.m_USBcanInst1.ResetCan(1, 0)
                 ' The list is cleared when either channel resets. The status bar keeps the result
                 ' of the last channel reset.
                 If bRetVal = USBcanServer.USBCAN_NO_ERROR Then
@@ -542,13 +542,13 @@ Partial Public Class MainForm
         ' succeeds, so a fuller FIFO is drained over several reads.
         Dim canMsgStructFifo(4) As USBcanServer.tCanMsgStruct
         Dim nMsgCount As Integer = 0
-        Dim bRetVal As Byte = CType(0, Byte)
-        Dim bChannel As Byte = CType(0, Byte)
+        Dim bRetVal As Byte = 0
+        Dim bChannel As Byte = 0
 
         ' Read out CAN FIFO.
         Do
             ' Read CAN message.
-            bChannel = CType(255, Byte)
+            bChannel = 255
             ' bChannel is reset to 255 before every read. The channel it holds afterwards is shown
             ' for every message of that batch.
             bRetVal = m_USBcanInst1.ReadCanMsg(bChannel, canMsgStructFifo, nMsgCount)
@@ -645,7 +645,7 @@ Partial Public Class MainForm
     Private Sub ReceiveStatus(ByVal bChannel_p As Integer)
 
         Dim tStatus As USBcanServer.tStatusStruct = Nothing
-        Dim bRetVal As Byte = CType(0, Byte)
+        Dim bRetVal As Byte = 0
 
         ' Update StatusBar
         bRetVal = Me.m_USBcanInst1.GetStatus(CType(bChannel_p, Byte), tStatus)
@@ -688,7 +688,7 @@ Partial Public Class MainForm
       m_RxThread = Nothing
 
             ' Close down the USB-CANmodul.
-            m_USBcanInst1.Shutdown(CType(&HFE, Byte), True)
+            m_USBcanInst1.Shutdown(&HFE, True)
 
             ' Cleared only after Shutdown, so the flag stays True while the instance is still in
             ' use.
