@@ -420,14 +420,11 @@ Partial Public Class MainForm
     Private Sub MenuItemHwInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemHwInfo.Click
         If m_fIsInst1Initialized = True Then
             Dim hwinfoDlg As New HwInfoForm
-            Dim usbcan1 As USBcanServer
 
             ' Update StatusBar
             StatusBarPanelText.Text = "Hardware Info"
 
-            usbcan1 = Me.m_USBcanInst1
-            hwinfoDlg.SetUSBcan(usbcan1)
-            Me.m_USBcanInst1 = usbcan1
+            hwinfoDlg.SetUSBcan(Me.m_USBcanInst1)
             hwinfoDlg.ShowDialog(Me)
 
         End If
@@ -620,13 +617,10 @@ Partial Public Class MainForm
             End If
         End If
 
-        Dim arrlstviewitem(1) As ListViewItem
-        arrlstviewitem.SetValue(New ListViewItem(astrItem), 0)
-
 
         ' Called from the receive thread. Invoke adds the item on the UI thread and waits until it
         ' is done.
-        CanMsgListView.Invoke(New DelegateListViewItem(AddressOf AddListViewItem), arrlstviewitem(0))
+        CanMsgListView.Invoke(New DelegateListViewItem(AddressOf AddListViewItem), New ListViewItem(astrItem))
 
     End Sub
 
