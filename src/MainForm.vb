@@ -343,8 +343,7 @@ Partial Public Class MainForm
         StatusBarPanelText.Text = "Sent CAN message"
         StatusBarPanelCode.Text = (bRetVal).ToString("X2")
 
-                System.Threading.Monitor.Enter(m_USBcanInst1)
-                Try
+                SyncLock m_USBcanInst1
                     ' add CAN message to list view, only when TxEchoMode not activated
                     If Not m_fTxEchoMode Then
                         ' In Tx echo mode the sent message comes back through the receive path and
@@ -354,9 +353,7 @@ Partial Public Class MainForm
                         ' Make the last added item visible
                         CanMsgListView.EnsureVisible(CanMsgListView.Items.Count - 1)
                     End If
-                Finally
-                    System.Threading.Monitor.Exit(m_USBcanInst1)
-                End Try
+                End SyncLock
 
             Else
                 'Update StatusBar
@@ -519,14 +516,11 @@ Partial Public Class MainForm
                 Case 0
                     ' Exit thread.
                     bExitLoop = True
-                    Exit Select
                 Case 1
                     ReceiveAllCanMessages()
-                    Exit Select
                 Case 2
                     ReceiveStatus(0)
                     ReceiveStatus(1)
-                    Exit Select
 
             End Select
 
